@@ -366,6 +366,7 @@ Public Class FrmMain
             If Me.InvokeRequired Then
                 Me.BeginInvoke(New PrinterControl.StateChangeDelegate(AddressOf PrinterControlStateChange), New Object() {obj, state})
             Else
+                SetStatus(state)
             End If
         Catch ex As Exception
             AppLogger.LogMsg(LogLevel.Fatal, "Error handling state change. {0}", ex.Message & vbNewLine & ex.ToString)
