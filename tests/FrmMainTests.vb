@@ -116,6 +116,7 @@ Public Class FrmMainTests
                 received.Append(Encoding.ASCII.GetString(buffer, 0, peer.GetStream().Read(buffer, 0, buffer.Length)))
             Loop
             Assert.AreEqual(PrinterLabel.BuildLabelFormat(1234, 5, New Zenvilix128(5, 1234).GetHexString), received.ToString())
+            WaitFor(Function() frm.lblPrinterStatus.Text = "Printer Service: Idle")
             peer.Close()
             listener.Stop()
         End Using
