@@ -29,7 +29,16 @@ Public Class FrmMainTests
         Return tmr
     End Function
 
-    Private Shared Function ConnectedForm(ByVal listener As TcpListener, ByRef peer As TcpClient) As FrmMain
+    Private ReadOnly listener As New TcpListener(IPAddress.Loopback, 9100)
+
+    ''' <summary>Closing, unlike Dispose, shuts each form's printer service down, as Exit does.</summary>
+    <TearDown>
+    Public Sub CloseFormsAndPrinter()
+        Application.OpenForms.Cast(Of Form)().ToList().ForEach(Sub(f) f.Close())
+        listener.Stop()
+    End Sub
+
+    Private Function ConnectedForm(ByRef peer As TcpClient) As FrmMain
         listener.Start()
         Dim frm As New FrmMain
         frm.Show()
@@ -64,94 +73,86 @@ Public Class FrmMainTests
 
     <Test>
     Public Sub PrinterStatusFollowsTheConnection()
-        Dim listener As New TcpListener(IPAddress.Loopback, 9100)
         Dim peer As TcpClient = Nothing
-        Using frm As FrmMain = ConnectedForm(listener, peer)
-            Assert.AreEqual(Color.LimeGreen, frm.lblPrinterStatus.BackColor)
-            peer.Close()
-            listener.Stop()
-            WaitFor(Function() frm.lblPrinterStatus.Text = "Printer Status: Disconnected")
-            Assert.AreEqual(Color.Red, frm.lblPrinterStatus.BackColor)
-        End Using
+        Dim frm As FrmMain = ConnectedForm(peer)
+        Assert.AreEqual(Color.LimeGreen, frm.lblPrinterStatus.BackColor)
+        peer.Close()
+        listener.Stop()
+        WaitFor(Function() frm.lblPrinterStatus.Text = "Printer Status: Disconnected")
+        Assert.AreEqual(Color.Red, frm.lblPrinterStatus.BackColor)
     End Sub
 
     <Test>
     Public Sub ComposeShowsTheEpcOnlyForEntriesThatFit()
-        Using frm As New FrmMain
-            frm.Show()
-            frm.txtTagType.Text = "5"
-            frm.txtUnitID.Text = "1234"
-            Assert.AreEqual("EPC  : " & New Zenvilix128(5, 1234).GetHexStringFull, frm.lblEPCValue.Text)
-            Assert.IsTrue(frm.btnSendToPrinter.Enabled And frm.lblEPCValue.Visible)
-            For Each entry As String In {"5a/1234", "200/1234", "5/", "5/1073741824"}
-                frm.txtTagType.Text = entry.Split("/"c)(0)
-                frm.txtUnitID.Text = entry.Split("/"c)(1)
-                Assert.IsFalse(frm.btnSendToPrinter.Enabled Or frm.lblEPCValue.Visible, entry)
-            Next
-        End Using
+        Dim frm As New FrmMain
+        frm.Show()
+        frm.txtTagType.Text = "5"
+        frm.txtUnitID.Text = "1234"
+        Assert.AreEqual("EPC  : " & New Zenvilix128(5, 1234).GetHexStringFull, frm.lblEPCValue.Text)
+        Assert.IsTrue(frm.btnSendToPrinter.Enabled And frm.lblEPCValue.Visible)
+        For Each entry As String In {"5a/1234", "200/1234", "5/", "5/1073741824"}
+            frm.txtTagType.Text = entry.Split("/"c)(0)
+            frm.txtUnitID.Text = entry.Split("/"c)(1)
+            Assert.IsFalse(frm.btnSendToPrinter.Enabled Or frm.lblEPCValue.Visible, entry)
+        Next
     End Sub
 
     <Test>
     Public Sub PrintSendsTheLabelAndRefusesEntriesOutOfRange()
-        Dim listener As New TcpListener(IPAddress.Loopback, 9100)
         Dim peer As TcpClient = Nothing
-        Using frm As FrmMain = ConnectedForm(listener, peer)
-            Dim messages As New List(Of String)
-            Using AnswerDialogs(Sub(f)
-                                    messages.Add(f.Text)
-                                    f.Close()
-                                End Sub)
-                frm.txtTagType.Text = "0"
-                frm.txtUnitID.Text = "1234"
-                frm.btnSendToPrinter.PerformClick()
-            End Using
-            Assert.AreEqual({"Invalid Entry"}, messages)
-
-            frm.txtTagType.Text = "5"
+        Dim frm As FrmMain = ConnectedForm(peer)
+        Dim messages As New List(Of String)
+        Using AnswerDialogs(Sub(f)
+                                messages.Add(f.Text)
+                                f.Close()
+                            End Sub)
+            frm.txtTagType.Text = "0"
+            frm.txtUnitID.Text = "1234"
             frm.btnSendToPrinter.PerformClick()
-            Dim received As New StringBuilder
-            Dim buffer(4095) As Byte
-            peer.ReceiveTimeout = 5000
-            Do Until received.ToString().Contains(Chr(27) & "Z")
-                received.Append(Encoding.ASCII.GetString(buffer, 0, peer.GetStream().Read(buffer, 0, buffer.Length)))
-            Loop
-            Assert.AreEqual(PrinterLabel.BuildLabelFormat(1234, 5, New Zenvilix128(5, 1234).GetHexString), received.ToString())
-            WaitFor(Function() frm.lblPrinterStatus.Text = "Printer Service: Idle")
-            peer.Close()
-            listener.Stop()
         End Using
+        Assert.AreEqual({"Invalid Entry"}, messages)
+
+        frm.txtTagType.Text = "5"
+        frm.btnSendToPrinter.PerformClick()
+        Dim received As New StringBuilder
+        Dim buffer(4095) As Byte
+        peer.ReceiveTimeout = 5000
+        Do Until received.ToString().Contains(Chr(27) & "Z")
+            received.Append(Encoding.ASCII.GetString(buffer, 0, peer.GetStream().Read(buffer, 0, buffer.Length)))
+        Loop
+        Assert.AreEqual(PrinterLabel.BuildLabelFormat(1234, 5, New Zenvilix128(5, 1234).GetHexString), received.ToString())
+        WaitFor(Function() frm.lblPrinterStatus.Text = "Printer Service: Idle")
     End Sub
 
     <Test>
     Public Sub OptionsNeedThePasswordAndOkSavesTheSettings()
         Dim original As String = App.Configuration.PrinterIPAddress
         Dim seen As New List(Of String)
-        Using frm As New FrmMain
-            frm.Show()
-            Dim password As String = "wrong"
-            Using AnswerDialogs(Sub(f)
-                                    seen.Add(f.Text)
-                                    If TypeOf f Is FrmEnterPassword Then
-                                        CType(f, FrmEnterPassword).txtPassword.Text = password
-                                        CType(f, FrmEnterPassword).btnOK.PerformClick()
-                                    ElseIf TypeOf f Is FrmOptions Then
-                                        CType(f, FrmOptions).txtPrinterIPAddress.Text = "localhost"
-                                        CType(f, FrmOptions).btnOK.PerformClick()
-                                    Else
-                                        f.Close()
-                                    End If
-                                End Sub)
-                frm.mnuOptions.PerformClick()
-                Assert.AreEqual({"Enter Password", "Invalid Password"}, seen)
-                Assert.AreEqual(original, AppSettings.Read().PrinterIPAddress)
+        Dim frm As New FrmMain
+        frm.Show()
+        Dim password As String = "wrong"
+        Using AnswerDialogs(Sub(f)
+                                seen.Add(f.Text)
+                                If TypeOf f Is FrmEnterPassword Then
+                                    CType(f, FrmEnterPassword).txtPassword.Text = password
+                                    CType(f, FrmEnterPassword).btnOK.PerformClick()
+                                ElseIf TypeOf f Is FrmOptions Then
+                                    CType(f, FrmOptions).txtPrinterIPAddress.Text = "localhost"
+                                    CType(f, FrmOptions).btnOK.PerformClick()
+                                Else
+                                    f.Close()
+                                End If
+                            End Sub)
+            frm.mnuOptions.PerformClick()
+            Assert.AreEqual({"Enter Password", "Invalid Password"}, seen)
+            Assert.AreEqual(original, AppSettings.Read().PrinterIPAddress)
 
-                seen.Clear()
-                password = "zenvilix"
-                frm.mnuOptions.PerformClick()
-            End Using
-            Assert.AreEqual({"Enter Password", "Options"}, seen)
-            Assert.AreEqual("localhost", AppSettings.Read().PrinterIPAddress)
+            seen.Clear()
+            password = "zenvilix"
+            frm.mnuOptions.PerformClick()
         End Using
+        Assert.AreEqual({"Enter Password", "Options"}, seen)
+        Assert.AreEqual("localhost", AppSettings.Read().PrinterIPAddress)
         App.Configuration.PrinterIPAddress = original
         App.Configuration.Write()
     End Sub
