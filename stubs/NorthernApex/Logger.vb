@@ -32,12 +32,14 @@ Namespace NorthernApex.Logger
 
     ''' <summary>
     ''' Formats a message and hands it to every added logger; called from any thread.
+    ''' Every FileLogger writes the same file, so an added one takes the place of the one before it.
     ''' </summary>
     Public Class AppLogger
         Private Shared ReadOnly Loggers As New List(Of FileLogger)
 
         Public Shared Sub Add(ByVal logger As FileLogger)
             SyncLock Loggers
+                Loggers.Clear()
                 Loggers.Add(logger)
             End SyncLock
         End Sub
