@@ -11,7 +11,7 @@ Public Class FrmMain
     Private ConnectionAttempts As Boolean = False
     Private PreviousAttemptStatus As Integer = 0
     Private TotalConnectonAttempts As Integer = 0
-    Private BMT128 As Zenvilix128
+    Private Zenvilix128Tag As Zenvilix128
     Private ValidationHandler As FormValidator
 
     Sub New()
@@ -169,9 +169,9 @@ Public Class FrmMain
         Try
             ' CInt throws on empty, non-numeric or beyond-Integer text, and the catch turns that
             ' into False so Print is disabled. A decimal entry is rounded, so "2.5" becomes 2. If
-            ' construction throws, BMT128 keeps its previous value.
-            BMT128 = New Zenvilix128(CInt(txtTagType.Text), CInt(txtUnitID.Text))
-            lblEPCValue.Text = "EPC  : " & BMT128.GetHexStringFull
+            ' construction throws, Zenvilix128Tag keeps its previous value.
+            Zenvilix128Tag = New Zenvilix128(CInt(txtTagType.Text), CInt(txtUnitID.Text))
+            lblEPCValue.Text = "EPC  : " & Zenvilix128Tag.GetHexStringFull
 
             ' Return True on success
             Return True
@@ -466,12 +466,12 @@ Public Class FrmMain
             ' both fields filled and parsable.
             If ValidateEntries() = True Then
                 ' When the printer is not connected nothing is sent and no message is shown.
-                If (BMT128 IsNot Nothing) And m_PrinterControl.IsConnected Then
+                If (Zenvilix128Tag IsNot Nothing) And m_PrinterControl.IsConnected Then
 
-                    Dim TagIdRtnHexWithOutSpaces As String = BMT128.GetHexStringFull.Replace(" ", "")
+                    Dim TagIdRtnHexWithOutSpaces As String = Zenvilix128Tag.GetHexStringFull.Replace(" ", "")
                     ' The label is built from GetHexString, while the screen shows
                     ' GetHexStringFull.
-                    Dim UnitTagLabelData As String = PrinterLabel.BuildLabelFormat(BMT128.UnitId, BMT128.IdType, BMT128.GetHexString)
+                    Dim UnitTagLabelData As String = PrinterLabel.BuildLabelFormat(Zenvilix128Tag.UnitId, Zenvilix128Tag.IdType, Zenvilix128Tag.GetHexString)
 
                     AppLogger.LogMsg(LogLevel.Debug, "3-line Label Format Processed: {0}", UnitTagLabelData)
 
