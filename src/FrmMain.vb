@@ -202,12 +202,11 @@ Public Class FrmMain
 
         Try
 
-            Dim pwd As String = App.Configuration.InstalledResourceCode
             Dim PasswordIsCorrect As Boolean
             Dim Cancelled As Boolean = False
 
             'check the password required to access the Config group
-            PasswordIsCorrect = CheckPasswordEntry(pwd, Cancelled)
+            PasswordIsCorrect = CheckPasswordEntry(App.Configuration.InstalledResourceCode, Cancelled)
 
             If PasswordIsCorrect = False Then Exit Sub
 
@@ -215,17 +214,8 @@ Public Class FrmMain
             ShutdownPrinterService()
             UpdateConnectionStatus()
 
-            Dim SavedCoreEndPointName As String
-            Dim SavedStationName As String
-            Dim SavedMaxTagsListBox As Integer
-
             ' Only reached after a correct password, so the argument is always False.
             Using frm As New FrmOptions(Not PasswordIsCorrect)
-
-                SavedCoreEndPointName = App.Configuration.CoreEndPointName
-                SavedStationName = App.Configuration.StationName
-                SavedMaxTagsListBox = App.Configuration.Max_Tags_On_Screen
-
 
                 frm.ShowDialog()
 
@@ -468,7 +458,6 @@ Public Class FrmMain
                 ' When the printer is not connected nothing is sent and no message is shown.
                 If (Zenvilix128Tag IsNot Nothing) And m_PrinterControl.IsConnected Then
 
-                    Dim TagIdRtnHexWithOutSpaces As String = Zenvilix128Tag.GetHexStringFull.Replace(" ", "")
                     ' The label is built from GetHexString, while the screen shows
                     ' GetHexStringFull.
                     Dim UnitTagLabelData As String = PrinterLabel.BuildLabelFormat(Zenvilix128Tag.UnitId, Zenvilix128Tag.IdType, Zenvilix128Tag.GetHexString)
